@@ -1,8 +1,7 @@
 Partial Module CodeAlg
     ''' <summary>
-    ''' Handlers below without a Handles clause, such as the Dog0Dog0 and Dog0Браузер10 ones, are
-    ''' not connected by these WithEvents fields. They run only when attached with AddHandler, so
-    ''' renaming one does not disconnect it.
+    ''' The handlers below are connected to these WithEvents fields by their Handles clauses, and
+    ''' follow whatever object the start puts into each field.
     ''' </summary>
     Public WithEvents Dog0Dog0 As runF
     Public WithEvents Dog0Браузер10 As runW
@@ -15,9 +14,10 @@ Partial Module CodeAlg
     Public WithEvents Dog0Кнопка70 As runB
     Public WithEvents Dog0Кнопка80 As runB
     Public WithEvents Dog0Кнопка90 As runB
+    Public WithEvents Dog0Текст10 As runT
 
 #Region "Форма.Dog"
-    Sub Dog0Dog0_DisposedEnd(sender As Object, e As System.EventArgs)
+    Sub Dog0Dog0_DisposedEnd(sender As Object, e As System.EventArgs) Handles Dog0Dog0.Disposed
         If DaOrNet(Dog0Dog0.Props.MainForm) Then
             ' isCLOSING is set before Application.Exit so that the FormClosing handlers of the
             ' other windows, raised during the exit, take the exit branch instead of cancelling. A
@@ -27,7 +27,7 @@ Partial Module CodeAlg
         End If
     End Sub
 
-    Sub Dog0Dog0_FormClosingNado(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Sub Dog0Dog0_FormClosingNado(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Dog0Dog0.FormClosing
         If DaOrNet(Dog0Dog0.Props.ForbidClose) Then
             ' With ForbidClose set, every close request is cancelled, including one raised by
             ' Application.Exit.
@@ -42,7 +42,7 @@ Partial Module CodeAlg
     End Sub
 #End Region
 #Region "Браузер.Dog"
-    Sub Dog0Браузер10_StatusTextChangedNado(sender As Object, e As EventArgs)
+    Sub Dog0Браузер10_StatusTextChangedNado(sender As Object, e As EventArgs) Handles Dog0Браузер10.StatusTextChanged
         ' Only non-empty text that parses as a relative or absolute URI replaces lastLink, so
         ' plain status messages leave the last link in place. sender is late-bound: a sender
         ' without StatusText or lastLink fails at run time.
@@ -52,11 +52,11 @@ Partial Module CodeAlg
     End Sub
 #End Region
 #Region "Текст.Dog"
-    Sub Dog0Браузер10_NewWindowNado(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Sub Dog0Браузер10_NewWindowNado(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Dog0Браузер10.NewWindow
         WebBrowser_NewWindowNado(sender, e)
     End Sub
 
-    Sub Dog0Текст10_KeyPressNado(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Sub Dog0Текст10_KeyPressNado(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Dog0Текст10.KeyPress
         ' A True result from TextBoxAllow marks the key as handled, so the character does not
         ' reach the text box.
         e.Handled = TextBoxAllow(sender, e)
@@ -176,7 +176,7 @@ Partial Module CodeAlg
     End Sub
 #End Region
 
-    Sub Dog0Dog0_Created(sender As Object, e As System.EventArgs)
+    Sub Dog0Dog0_Created(sender As Object, e As System.EventArgs) Handles Dog0Dog0.Load
         ' Each event handler does nothing while RunProj.isINITIALIZATED is set. Every handler also
         ' opens a PropertysSobyt under the event's name and calls Zavershit after its actions, so
         ' new actions belong between the two.
@@ -184,7 +184,7 @@ Partial Module CodeAlg
         Dim s As New PropertysSobyt(Dog0Dog0.MyObj, e, Nothing, "Создание") : s.Zavershit()
     End Sub
 
-    Sub Dog0Браузер10_Filedownload(sender As Object, e As EventArgs)
+    Sub Dog0Браузер10_Filedownload(sender As Object, e As EventArgs) Handles Dog0Браузер10.FileDownload
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Браузер10.MyObj, e, Nothing, "Страница загружается")
         ' Every load event adds the current Documenttitle to the journal list, including repeated
@@ -198,7 +198,7 @@ Partial Module CodeAlg
         s.Zavershit()
     End Sub
 
-    Sub Dog0Браузер10_Documentcompleted(sender As Object, e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
+    Sub Dog0Браузер10_Documentcompleted(sender As Object, e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles Dog0Браузер10.DocumentCompleted
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Браузер10.MyObj, e, Nothing, "Страница загрузилась")
         RunProj.GetObjFromUniqName("Dog.Рисунок5").Props.Enabled = "Нет"
@@ -206,28 +206,28 @@ Partial Module CodeAlg
         s.Zavershit()
     End Sub
 
-    Sub Dog0Браузер10_Statustextchanged(sender As Object, e As EventArgs)
+    Sub Dog0Браузер10_Statustextchanged(sender As Object, e As EventArgs) Handles Dog0Браузер10.StatusTextChanged
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Браузер10.MyObj, e, Nothing, "Статусная строка изменилась")
         RunProj.GetObjFromUniqName("Dog.Надпись3").Props.Text = RunProj.GetObjFromUniqName("Dog.Браузер1").Props.Statustext
         s.Zavershit()
     End Sub
 
-    Sub Dog0Кнопка10_Click(sender As Object, e As EventArgs)
+    Sub Dog0Кнопка10_Click(sender As Object, e As EventArgs) Handles Dog0Кнопка10.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Кнопка10.MyObj, e, Nothing, "Клик")
         RunProj.GetObjFromUniqName("Dog.Браузер1").Props.Goback()
         s.Zavershit()
     End Sub
 
-    Sub Dog0Кнопка20_Click(sender As Object, e As EventArgs)
+    Sub Dog0Кнопка20_Click(sender As Object, e As EventArgs) Handles Dog0Кнопка20.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Кнопка20.MyObj, e, Nothing, "Клик")
         RunProj.GetObjFromUniqName("Dog.Браузер1").Props.Goforward()
         s.Zavershit()
     End Sub
 
-    Sub Dog0Кнопка30_Click(sender As Object, e As EventArgs)
+    Sub Dog0Кнопка30_Click(sender As Object, e As EventArgs) Handles Dog0Кнопка30.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Кнопка30.MyObj, e, Nothing, "Клик")
         ' The argument "полностью" selects the refresh mode passed to Refreshpage.
@@ -235,21 +235,21 @@ Partial Module CodeAlg
         s.Zavershit()
     End Sub
 
-    Sub Dog0Кнопка40_Click(sender As Object, e As EventArgs)
+    Sub Dog0Кнопка40_Click(sender As Object, e As EventArgs) Handles Dog0Кнопка40.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Кнопка40.MyObj, e, Nothing, "Клик")
         RunProj.GetObjFromUniqName("Dog.Браузер1").Props.[Stop]()
         s.Zavershit()
     End Sub
 
-    Sub Dog0Кнопка50_Click(sender As Object, e As EventArgs)
+    Sub Dog0Кнопка50_Click(sender As Object, e As EventArgs) Handles Dog0Кнопка50.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Кнопка50.MyObj, e, Nothing, "Клик")
         RunProj.GetObjFromUniqName("Dog.Браузер1").Props.Gohome()
         s.Zavershit()
     End Sub
 
-    Sub Dog0Кнопка60_Click(sender As Object, e As EventArgs)
+    Sub Dog0Кнопка60_Click(sender As Object, e As EventArgs) Handles Dog0Кнопка60.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Кнопка60.MyObj, e, Nothing, "Клик")
         ' The address box text is assigned to Url as typed, with no check here.
@@ -257,21 +257,21 @@ Partial Module CodeAlg
         s.Zavershit()
     End Sub
 
-    Sub Dog0Кнопка70_Click(sender As Object, e As EventArgs)
+    Sub Dog0Кнопка70_Click(sender As Object, e As EventArgs) Handles Dog0Кнопка70.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Кнопка70.MyObj, e, Nothing, "Клик")
         RunProj.GetObjFromUniqName("Про програму.Про програму").Props.Show()
         s.Zavershit()
     End Sub
 
-    Sub Dog0Кнопка80_Click(sender As Object, e As EventArgs)
+    Sub Dog0Кнопка80_Click(sender As Object, e As EventArgs) Handles Dog0Кнопка80.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Кнопка80.MyObj, e, Nothing, "Клик")
         RunProj.GetObjFromUniqName("Ми вконтакте.Ми вконтакте").Props.Show()
         s.Zavershit()
     End Sub
 
-    Sub Dog0Кнопка90_Click(sender As Object, e As EventArgs)
+    Sub Dog0Кнопка90_Click(sender As Object, e As EventArgs) Handles Dog0Кнопка90.Click
         If RunProj.isINITIALIZATED Then Exit Sub
         Dim s As New PropertysSobyt(Dog0Кнопка90.MyObj, e, Nothing, "Клик")
         ' The Фото window is not shown here. Dog0Секундомер10_Tick shows it when the timer fires,
