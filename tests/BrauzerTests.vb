@@ -9,7 +9,7 @@ Public Class BrauzerTests
     Private ReadOnly zavershennye As New List(Of String)
 
     ''' <summary>Starts the program, noting each address the browser completes.</summary>
-    Private Sub Brauzer_(shagi As Action)
+    Private Sub ZapustitBrauzer(shagi As Action)
         Zapustit(Sub()
                      brauzer = Obj("Dog.Браузер1")
                      AddHandler brauzer.DocumentCompleted, Sub(s, e) zavershennye.Add(If(e.Url Is Nothing, "", e.Url.ToString()))
@@ -28,7 +28,7 @@ Public Class BrauzerTests
 
     <Fact>
     Sub TypedAddressLoadsThePageIntoTheJournalWithTheLoadingPictures()
-        Brauzer_(Sub()
+        ZapustitBrauzer(Sub()
                      Dim pokaZagruzhaetsya As String = Nothing
                      AddHandler brauzer.FileDownload, Sub() pokaZagruzhaetsya = Obj("Dog.Рисунок5").Props.Enabled & Obj("Dog.Рисунок2").Props.Visible
                      Obj("Dog.Текст1").Text = server.Adres & "a"
@@ -43,7 +43,7 @@ Public Class BrauzerTests
     <Fact>
     Sub BackForwardRefreshAndHome()
         Environment.SetEnvironmentVariable("DOG_HOME", server.Adres & "c")
-        Brauzer_(Sub()
+        ZapustitBrauzer(Sub()
                      brauzer.Props.Url = server.Adres & "a"
                      Zagruzheno(1)
                      brauzer.Props.Url = server.Adres & "b"
@@ -59,7 +59,7 @@ Public Class BrauzerTests
 
     <Fact>
     Sub StopCancelsTheLoad()
-        Brauzer_(Sub()
+        ZapustitBrauzer(Sub()
                      Obj("Dog.Текст1").Text = server.Adres & "slow"
                      Obj("Dog.Кнопка6").PerformClick()
                      Zhdat(Function() server.Zaprosy.Contains("/slow"))
@@ -73,7 +73,7 @@ Public Class BrauzerTests
 
     <Fact>
     Sub StatusLineAndNewWindowLinkOpensInTheSameBrowser()
-        Brauzer_(Sub()
+        ZapustitBrauzer(Sub()
                      brauzer.Props.Url = server.Adres & "a"
                      Zagruzheno(1)
                      Dim ssylka = brauzer.Controls.OfType(Of LinkLabel).Single(Function(l) l.Text = "Нове вікно")
@@ -91,7 +91,7 @@ Public Class BrauzerTests
 
     <Fact>
     Sub VkButtonsOpenTheirAddressesAndFailedLoadsComplete()
-        Brauzer_(Sub()
+        ZapustitBrauzer(Sub()
                      Obj("Dog.Кнопка8").PerformClick()
                      For i = 1 To 3
                          Obj("Ми вконтакте.Кнопка" & i).PerformClick()
@@ -104,7 +104,7 @@ Public Class BrauzerTests
 
     <Fact>
     Sub ChosenBookmarkOpens()
-        Brauzer_(Sub()
+        ZapustitBrauzer(Sub()
                      Obj("Dog.Текст2").Text = server.Adres & "b"
                      Podnyat(Obj("Dog.Надпись5"), "OnClick")
                      Obj("Dog.Список1").SelectedIndex = 0
