@@ -111,7 +111,9 @@ Public Class WebBrowser
 
     ''' <summary>Shows the title, the text and a LinkLabel for each link of the page, then completes.</summary>
     Private Sub Pokazat(adres As String, soderzhanie As String, html As String)
-        Controls.Clear()
+        Do While Controls.Count > 0
+            Controls(0).Dispose()
+        Loop
         Controls.Add(New Label With {.Text = zagolovok, .AutoSize = True, .UseMnemonic = False, .Font = New Font(Font, FontStyle.Bold)})
         Controls.Add(New Label With {.Text = soderzhanie, .AutoSize = True, .UseMnemonic = False, .MaximumSize = New Size(Math.Max(Width - 30, 100), 0)})
         Dim baza As Uri = Nothing, cel As Uri = Nothing
