@@ -31,11 +31,10 @@ Public Sub Dog0Надпись50_Click(sender As Object, e As System.EventArgs) H
 If RunProj.isINITIALIZATED Then Exit Sub
 
 Dim как As New PropertysSobyt( Dog0Надпись50.MyObj, e, Nothing, "Клик")
-' The file receives the Tag value from before this click, and the next line then replaces it. For
-' example, if Tag holds "a" and Текст2 holds "b", the file gets "a", Tag becomes "b" and the list
-' gains "b".
-RunProj.GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Saveinfile("\Рисунки\1.txt", RunProj.GetObjFromUniqName("Dog.Память1").Props.Tag, "по умолчанию")
+' Tag takes the text of Текст2 first, so the file gets the bookmark of this click. For example, if
+' Текст2 holds "b", Tag becomes "b", the file gets "b" and the list gains "b".
 RunProj.GetObjFromUniqName("Dog.Память1").Props.Tag = RunProj.GetObjFromUniqName("Dog.Текст2").Props.Text
+RunProj.GetObjFromUniqName("_Полезные объекты._Файлы и папки").Props.Saveinfile("\Рисунки\1.txt", RunProj.GetObjFromUniqName("Dog.Память1").Props.Tag, "по умолчанию")
 RunProj.GetObjFromUniqName("Dog.Список1").Props.Itemsadd(RunProj.GetObjFromUniqName("Dog.Текст2").Props.Text)
 как.Zavershit()
 End Sub

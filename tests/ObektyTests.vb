@@ -5,7 +5,7 @@ Public Class ObektyTests
     Inherits Programma
 
     <Fact>
-    Sub BookmarksAddSavingThePreviousOneAndRemoveTheSelected()
+    Sub BookmarksAddSavingTheNewOneAndRemoveTheSelected()
         Dim papka = Path.Combine(Application.StartupPath, "Рисунки")
         If Directory.Exists(papka) Then Directory.Delete(papka, True)
         Zapustit(Sub()
@@ -14,7 +14,7 @@ Public Class ObektyTests
                          Obj("Dog.Текст2").Text = zakladka
                          Podnyat(Obj("Dog.Надпись5"), "OnClick")
                      Next
-                     Assert.Equal("about:blank#1", File.ReadAllText(Path.Combine(papka, "1.txt")))
+                     Assert.Equal("about:blank#2", File.ReadAllText(Path.Combine(papka, "1.txt")))
                      Assert.Equal("about:blank#2", Obj("Dog.Память1").Props.Tag)
                      Podnyat(Obj("Dog.Надпись6"), "OnClick")
                      Assert.Equal(2, spisok.Items.Count)
