@@ -1,6 +1,5 @@
 Option Strict Off
 Imports System.Windows.Forms
-Imports HWND = System.Int32
 Imports System.Drawing
 
 Partial Module CodeAlg
