@@ -11,7 +11,7 @@ Partial Module CodeAlg
 		' brackets the handler's work.
 		Dim pr0 As New PropertysSobyt(Меню0Точка50.MyObj, e, Nothing, "Изменение отметки")
 
-		' All three options write the same target, Dog.Рисунок5; only the source differs, so the
+		' All six options of Меню write the same target, Dog.Рисунок5; only the source differs, so the
 		' last option chosen wins.
 		GetObjFromUniqName("Dog.Рисунок5").Props.Image = GetObjFromUniqName("Меню.Рисунок5").Props.Image
 
